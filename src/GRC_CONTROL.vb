@@ -83,7 +83,7 @@ Public Class GRC_CONTROL
         Label11.Visible = False
 
 
-        OpenFileDialog1.InitialDirectory = Path.GetDirectoryName(Assembly.GetExecutingAssembly().CodeBase)
+        OpenFileDialog1.InitialDirectory = Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location)
 
         OpenFileDialog1.FileName = "Phone_book.txt"
 
@@ -124,7 +124,6 @@ Public Class GRC_CONTROL
         SerialPort1.Parity = Parity.None
         SerialPort1.StopBits = StopBits.One
         SerialPort1.Handshake = Handshake.None
-        SerialPort1.ReceivedBytesThreshold = 1
 
         port_array = System.IO.Ports.SerialPort.GetPortNames
 
@@ -177,6 +176,7 @@ Public Class GRC_CONTROL
             SerialPort1.Open()
         Catch myException
             MsgBox(myException.Message.ToString)
+            Exit Sub
         Finally
         End Try
 
@@ -314,9 +314,12 @@ Public Class GRC_CONTROL
 
     Private Sub DataGridView1_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellValueChanged
         ' Tabs and spaces are stripped so stored values never contain the TAB separator. Names
-        ' lose their spaces as well.
-        DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = Replace(DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value, Chr(9), "")
-        DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = Replace(DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value, " ", "")
+        ' lose their spaces as well. The cell is set only when that changes it, as setting it
+        ' raises this event again.
+        Dim my_str As String = Replace(Replace(DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value, Chr(9), ""), " ", "")
+        If my_str <> DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value Then
+            DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = my_str
+        End If
     End Sub
 
     Private Sub DataGridView1_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles DataGridView1.EditingControlShowing
@@ -509,6 +512,8 @@ no_gsm_missage:
                         End If
                     Loop
                 End If
+            Catch myException As ThreadAbortException
+                ' The form is closing: the reader ends quietly.
             Catch
                 MsgBox("debug")
 
