@@ -216,7 +216,9 @@ Public Class GRC_CONTROL
         Dim my_str As String
         Dim startline As Integer = 1
         Dim stopline As Integer = 1
-        OpenFileDialog1.ShowDialog()
+        If OpenFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+            Return
+        End If
         My_file = OpenFileDialog1.FileName
         Dim file_text As String
         Dim my_regex As Regex
@@ -275,8 +277,8 @@ Public Class GRC_CONTROL
             stopline = stopline + 1
 
             ' Position Len is never examined, so the last row is stored only if the file ends in
-            ' CR LF.
-            If stopline >= Len(file_text) Then
+            ' CR LF. Lines past the 200 rows are not read.
+            If stopline >= Len(file_text) Or num_of_line > 199 Then
                 Exit Do
             End If
         Loop
@@ -461,7 +463,7 @@ no_gsm_missage:
     Private Sub my_wait(ByVal my_time As Integer)
         RX_timeout = 0
         t.Change(my_time, Timeout.Infinite)
-        Do While (RX_timeout = 0)
+        Do While (Thread.VolatileRead(RX_timeout) = 0)
         Loop
     End Sub
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
@@ -515,6 +517,7 @@ no_gsm_missage:
             Catch myException As ThreadAbortException
                 ' The form is closing: the reader ends quietly.
             Catch
+                received_bytetoline = ""
                 MsgBox("debug")
 
             End Try
@@ -654,10 +657,9 @@ no_gsm_missage:
         TextBox2.Text = TextBox2.Text + Chr(10) + Chr(13) + my_text
         TextBox2.Update()
 
-        ' my_wait leaves RX_timeout at 1 and this loop does not reset it. The prompt therefore
-        ' gets a single 200 ms window before the timeout branch is taken.
+        RX_timeout = 0
+        t.Change(6000, Timeout.Infinite)
         Do While (True)
-            my_wait(200)
             ' The ">" prompt is not followed by an LF, so it never reaches Received_line. It is
             ' looked for in the partial line the reader is still building.
             If Mid(received_bytetoline, 1, 1) = ">" Then
@@ -667,7 +669,7 @@ no_gsm_missage:
                 Exit Do
             ElseIf (Received_line <> "") Then
 
-                TextBox2.Text = TextBox2.Text + Chr(10) + Chr(13) + Chr(received_byte)
+                TextBox2.Text = TextBox2.Text + Chr(10) + Chr(13) + Received_line
                 TextBox2.Update()
                 Received_line = ""
 
@@ -852,17 +854,6 @@ no_gsm_missage:
 
                     Next index
 
-                    ' Setting either radio button also changes the other one.
-                    ' RadioButton2_CheckedChanged then runs Prefered_SMS_Storage, a nested AT+CPMS
-                    ' exchange that re-arms t. It runs while this +CPMS: line is still in
-                    ' Received_line and may consume lines meant for this loop. No exchange happens
-                    ' if the selection already matches.
-                    If storage = "SM" Then
-                        RadioButton1.Checked = True
-                        RadioButton1.Update()
-                    Else
-                        RadioButton2.Checked = True
-                    End If
                     TextBox2.Text = TextBox2.Text + Chr(10) + Chr(13) + Received_line
                     TextBox2.Update()
                     Received_line = ""
@@ -886,6 +877,17 @@ no_gsm_missage:
         TextBox2.Text = TextBox2.Text + Chr(10) + Chr(13) + Received_line
         TextBox2.Update()
         Received_line = ""
+
+        ' Setting either radio button also changes the other one.
+        ' RadioButton2_CheckedChanged then runs Prefered_SMS_Storage, an AT+CPMS exchange of its
+        ' own, so it is set once this exchange has ended. No exchange happens if the selection
+        ' already matches.
+        If storage = "SM" Then
+            RadioButton1.Checked = True
+            RadioButton1.Update()
+        ElseIf storage IsNot Nothing Then
+            RadioButton2.Checked = True
+        End If
 
     End Sub
     ''' <summary>
@@ -1145,7 +1147,9 @@ no_gsm_missage:
             GoTo Exit_Message
         End If
 
-        OpenFileDialog1.ShowDialog()
+        If OpenFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+            GoTo Exit_Message
+        End If
         My_file = OpenFileDialog1.FileName
 
         If System.IO.File.Exists(My_file) = False Then
@@ -1249,7 +1253,7 @@ no_gsm_missage:
                     received_bytetoline = ""
                     Exit Do
                 ElseIf (Received_line <> "") Then
-                    TextBox2.Text = TextBox2.Text + Chr(10) + Chr(13) + Chr(received_byte)
+                    TextBox2.Text = TextBox2.Text + Chr(10) + Chr(13) + Received_line
                     TextBox2.Update()
                     Received_line = ""
 

@@ -174,6 +174,9 @@ Public Class GRC_CONTROL_Tests
         Clear_Grid()
         Assert.IsEmpty(Click(Main_form.Button2, Work_File("load.txt", "5551234" & vbTab & "HOME" & vbCrLf & "5559876" & vbTab & "WORK" & vbCrLf)))
         Assert.AreEqual({"5551234", "HOME", "5559876", "WORK", ""}, {Cell(0, 1), Cell(0, 2), Cell(1, 1), Cell(1, 2), Cell(2, 1)})
+        Cell(0, 1) = "5550000"
+        Assert.IsEmpty(Click(Main_form.Button2, New String() {Nothing}))
+        Assert.AreEqual("5550000", Cell(0, 1))
     End Sub
 
     <Test>
@@ -277,6 +280,14 @@ Public Class GRC_CONTROL_Tests
         Next
         StringAssert.Contains("AT+CMGR=301", Main_form.TextBox2.Text)
         StringAssert.Contains("AT+CPMS=""MT"",""MT"",""MT""", Main_form.TextBox2.Text)
+        ' MODULE chosen while the module keeps the SIM CARD: the read takes the MODULE slots and
+        ' the selection follows the module.
+        Click(Main_form.RadioButton1)
+        Click(Main_form.Button6)
+        Assert.AreEqual({"port is not open"}, Click(Main_form.RadioButton2))
+        Connect(Module_port)
+        Assert.IsEmpty(Click(Main_form.Button9))
+        Assert.AreEqual({"MODULE text 1", True}, {Main_form.TextBox1.Text.TrimEnd(vbCr), Main_form.RadioButton1.Checked})
     End Sub
 
     <Test>
@@ -297,8 +308,9 @@ Public Class GRC_CONTROL_Tests
         Assert.AreEqual(first_file, File.ReadAllBytes(amr_file))
         Assert.IsEmpty(Click(Main_form.Button7, Path.Combine(Work_folder, "second.amr")))
         Assert.AreEqual(second_file, File.ReadAllBytes(amr_file))
-        Main_form.OpenFileDialog1.FileName = Path.Combine(Work_folder, "missing.amr")
-        Assert.AreEqual({Main_form.OpenFileDialog1.FileName + " does not exist"}, Click(Main_form.Button7, New String() {Nothing}))
+        File.Delete(amr_file)
+        Assert.IsEmpty(Click(Main_form.Button7, New String() {Nothing}))
+        Assert.IsFalse(File.Exists(amr_file))
     End Sub
 
     <Test>
