@@ -18,5 +18,5 @@ export LD_PRELOAD="$PWD/stubs/bin/ptyioctl.so"
 if [ -n "$DISPLAY" ]; then
     mono src/bin/Debug/net48/GRCCONTROL.exe
 else
-    xvfb-run -a mono src/bin/Debug/net48/GRCCONTROL.exe
+    xvfb-run -a -s "-screen 0 1280x1024x24 -noreset" mono src/bin/Debug/net48/GRCCONTROL.exe
 fi
