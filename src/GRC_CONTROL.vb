@@ -45,7 +45,7 @@ Public Class GRC_CONTROL
 
 
     End Sub
-    Public Sub Form1_KeyPress( _
+    Public Sub GRC_CONTROL_KeyPress( _
         ByVal sender As Object, _
         ByVal e As System.Windows.Forms.KeyPressEventArgs) _
         Handles Me.KeyPress
