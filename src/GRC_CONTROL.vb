@@ -897,7 +897,6 @@ no_gsm_missage:
     ''' the body was already read.
     ''' </summary>
     Private Function Read_SMS(ByVal index As Integer)
-        Dim i As Integer
         Dim message As String
         Dim my_text As String
         GSM_OP_STAT = True
@@ -906,14 +905,12 @@ no_gsm_missage:
             Return ""
         End If
 
-        i = index
-
         Read_SMS = ""
 
         SerialPort1.DiscardInBuffer()
         my_wait(100)
 
-        my_text = "AT+CMGR=" + i.ToString + Chr(13)
+        my_text = "AT+CMGR=" + index.ToString + Chr(13)
         If SerialPort1.IsOpen = True Then
             SerialPort1.Write(my_text)
         End If
